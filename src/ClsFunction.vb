@@ -1,0 +1,4 @@
+Namespace InventoryReportClass
+    Public Class ClsFunction
+    End Class
+End Namespace
