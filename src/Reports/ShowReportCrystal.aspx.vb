@@ -88,20 +88,26 @@ Partial Class Reports_ShowReportCrystal
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim oRpt As New ReportDocument
-        ' Day, full month name and four-digit year joined by " / ". The month name follows the
-        ' server's current culture.
-        Dim Today As String = Format(System.DateTime.Now, "dd / MMMM / yyyy")
-        oRpt.Load(LblPath.Text)
+        Try
+            ' Day, full month name and four-digit year joined by " / ". The month name follows the
+            ' server's current culture.
+            Dim Today As String = Format(System.DateTime.Now, "dd / MMMM / yyyy")
+            oRpt.Load(LblPath.Text)
 
-        oRpt.SetDataSource(Grview.DataSource)
-        ' These names must match the parameter fields defined in every layout listed above.
-        oRpt.SetParameterValue("TxtHeader1", LblHeader.Text.ToString)
-        oRpt.SetParameterValue("TxtHeader2", LblHead2.Text.ToString)
-        oRpt.SetParameterValue("TxtMember", LblMember.Text.ToString)
-        oRpt.SetParameterValue("TxtFooter1", Today)
-        ' False shows the PDF in the browser instead of downloading it. The file name is the same
-        ' for every layout.
-        oRpt.ExportToHttpResponse(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, Response, False, "DocumentTransfer")
+            oRpt.SetDataSource(Grview.DataSource)
+            ' These names must match the parameter fields defined in every layout listed above.
+            oRpt.SetParameterValue("TxtHeader1", LblHeader.Text.ToString)
+            oRpt.SetParameterValue("TxtHeader2", LblHead2.Text.ToString)
+            oRpt.SetParameterValue("TxtMember", LblMember.Text.ToString)
+            oRpt.SetParameterValue("TxtFooter1", Today)
+            ' False shows the PDF in the browser instead of downloading it. The file name is the same
+            ' for every layout.
+            oRpt.ExportToHttpResponse(CrystalDecisions.Shared.ExportFormatType.PortableDocFormat, Response, False, "DocumentTransfer")
+        Finally
+            ' The export ends the response by aborting the request, so the report is closed here.
+            oRpt.Close()
+            oRpt.Dispose()
+        End Try
 
     End Sub
 End Class

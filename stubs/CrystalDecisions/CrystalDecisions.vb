@@ -16,6 +16,7 @@ End Namespace
 
 Namespace CrystalDecisions.CrystalReports.Engine
     Public Class ReportDocument
+        Inherits System.ComponentModel.Component
         Private LayoutName As String
         Private Fields As String()
         Private Rows As DataTable
@@ -25,6 +26,13 @@ Namespace CrystalDecisions.CrystalReports.Engine
         Public Sub Load(ByVal filename As String)
             Fields = IO.File.ReadAllLines(filename)
             LayoutName = IO.Path.GetFileName(filename)
+        End Sub
+
+        ''' <summary>Releases the layout, the rows and the parameter values.</summary>
+        Public Sub Close()
+            Fields = Nothing
+            Rows = Nothing
+            Values.Clear()
         End Sub
 
         Public Sub SetDataSource(ByVal dataSource As DataTable)
