@@ -96,9 +96,9 @@ Partial Class Reports_ShowReportCrystal
 
             oRpt.SetDataSource(Grview.DataSource)
             ' These names must match the parameter fields defined in every layout listed above.
-            oRpt.SetParameterValue("TxtHeader1", LblHeader.Text.ToString)
-            oRpt.SetParameterValue("TxtHeader2", LblHead2.Text.ToString)
-            oRpt.SetParameterValue("TxtMember", LblMember.Text.ToString)
+            oRpt.SetParameterValue("TxtHeader1", LblHeader.Text)
+            oRpt.SetParameterValue("TxtHeader2", LblHead2.Text)
+            oRpt.SetParameterValue("TxtMember", LblMember.Text)
             oRpt.SetParameterValue("TxtFooter1", Today)
             ' False shows the PDF in the browser instead of downloading it. The file name is the same
             ' for every layout.
